@@ -75,14 +75,14 @@ Public Class Form1
         Else
             btnAnalyse.Enabled = False
         End If
-        ' No longer need the view button
-        btnView.Enabled = False
         ' view is Nothing until View has been pressed once, and the empty Catch absorbs the call
         ' on Nothing.
         Try
             view.CloseMe()
         Catch ex As Exception
         End Try
+        ' No longer need the view button
+        btnView.Enabled = False
     End Sub
 
 
