@@ -951,6 +951,7 @@ namespace pod
                         if (hi_tcpClient.Connected)
                         {
                             serial_state = Control_Method.tcp_hi;
+                            pTimer.Enabled = true;
                             bt_serial.Text = "断开连接";
                         }
                     }
@@ -1760,7 +1761,6 @@ namespace pod
         {
             
             protocol.a2.cmd = 1;
-            protocol.a2.cmd = 0;
             protocol.pack_id = 1;
             protocol.pack_len = 16;
             send_check();
