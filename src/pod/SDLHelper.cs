@@ -16,6 +16,7 @@ namespace pod
         const int SDL_TEXTUREACCESS_STREAMING = 1;
 
         [DllImport(Lib, EntryPoint = "SDL_Init")] static extern int Init(uint flags);
+        [DllImport(Lib)] static extern bool SDL_SetHint(string name, string value);
         [DllImport(Lib)] static extern IntPtr SDL_CreateWindowFrom(IntPtr data);
         [DllImport(Lib)] static extern void SDL_DestroyWindow(IntPtr window);
         [DllImport(Lib)] static extern IntPtr SDL_CreateRenderer(IntPtr window, int index, uint flags);
@@ -35,6 +36,8 @@ namespace pod
         {
             lock (Lock)
             {
+                // Software drawing: the control's window may not suit OpenGL.
+                SDL_SetHint("SDL_FRAMEBUFFER_ACCELERATION", "0");
                 if (window == IntPtr.Zero && Init(SDL_INIT_VIDEO) < 0) return -1;
                 if (texture != IntPtr.Zero) SDL_DestroyTexture(texture);
                 if (renderer != IntPtr.Zero) SDL_DestroyRenderer(renderer);
@@ -42,7 +45,7 @@ namespace pod
                 Width = Math.Max(width, 2) & ~1;
                 Height = Math.Max(height, 2) & ~1;
                 window = SDL_CreateWindowFrom(handle);
-                renderer = SDL_CreateRenderer(window, -1, 1);  // software: the control's visual may not suit OpenGL
+                renderer = SDL_CreateRenderer(window, -1, 1);
                 texture = SDL_CreateTexture(renderer, SDL_PIXELFORMAT_ARGB8888, SDL_TEXTUREACCESS_STREAMING, Width, Height);
                 return texture == IntPtr.Zero ? -1 : 0;
             }

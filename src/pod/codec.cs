@@ -72,8 +72,8 @@ namespace pod
             AVCodecContext* ctx = null;
             try
             {
-                if (en_remove == 1) RunFrames(url, opts, pkt, frame, ref ctx);
-                else RunStream(url, format, opts, pkt, frame, ref ctx);
+                if (en_remove == 1) RunFrames(url, &opts, pkt, frame, ref ctx);
+                else RunStream(url, format, &opts, pkt, frame, ref ctx);
             }
             finally
             {
@@ -86,11 +86,11 @@ namespace pod
             }
         }
 
-        void RunStream(string url, string format, AVDictionary* opts, AVPacket* pkt, AVFrame* frame, ref AVCodecContext* ctx)
+        void RunStream(string url, string format, AVDictionary** opts, AVPacket* pkt, AVFrame* frame, ref AVCodecContext* ctx)
         {
             if (format != null) ffmpeg.avdevice_register_all();
             AVFormatContext* fc = null;
-            if (ffmpeg.avformat_open_input(&fc, url, format == null ? null : ffmpeg.av_find_input_format(format), &opts) < 0) return;
+            if (ffmpeg.avformat_open_input(&fc, url, format == null ? null : ffmpeg.av_find_input_format(format), opts) < 0) return;
             AVCodec* decoder = null;
             int index = ffmpeg.av_find_best_stream(fc, AVMediaType.AVMEDIA_TYPE_VIDEO, -1, -1, &decoder, 0);
             if (index >= 0 && (ctx = Open(decoder)) != null)
@@ -102,10 +102,10 @@ namespace pod
             ffmpeg.avformat_close_input(&fc);
         }
 
-        void RunFrames(string url, AVDictionary* opts, AVPacket* pkt, AVFrame* frame, ref AVCodecContext* ctx)
+        void RunFrames(string url, AVDictionary** opts, AVPacket* pkt, AVFrame* frame, ref AVCodecContext* ctx)
         {
             AVIOContext* io = null;
-            if (ffmpeg.avio_open2(&io, url, ffmpeg.AVIO_FLAG_READ, null, &opts) < 0) return;
+            if (ffmpeg.avio_open2(&io, url, ffmpeg.AVIO_FLAG_READ, null, opts) < 0) return;
             AVCodec* decoder = ffmpeg.avcodec_find_decoder(AVCodecID.AV_CODEC_ID_H264);
             AVCodecParserContext* parser = ffmpeg.av_parser_init((int)AVCodecID.AV_CODEC_ID_H264);
             ctx = Open(decoder);
