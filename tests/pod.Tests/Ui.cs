@@ -101,7 +101,7 @@ namespace pod.Tests
             new Thread(() =>
             {
                 IPEndPoint from = null;
-                try { while (true) { var f = control.Receive(ref from); if (Environment.GetEnvironmentVariable("PEERDEBUG") != null) Console.WriteLine(BitConverter.ToString(f)); lock (frames) frames.Add(f); } } catch (Exception) { }
+                try { while (true) { var f = control.Receive(ref from); lock (frames) frames.Add(f); } } catch (Exception) { }
             }) { IsBackground = true }.Start();
         }
 
