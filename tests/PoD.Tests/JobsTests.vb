@@ -75,6 +75,12 @@ Public Class JobsTests
             v.cboChromo.SelectedIndex = 2
             Assert.Equal("Chromosome: 3", v.Text)
             Assert.NotSame(bm, v.pORF.Image)
+            ' SNP dots are blue, on the row below the scale; the Options menu turns them off.
+            Dim dots = Function() Enumerable.Range(0, v.pORF.Width).Count(Function(x) DirectCast(v.pORF.Image, Bitmap).GetPixel(x, 30).ToArgb = Color.Blue.ToArgb)
+            Assert.True(dots() > 0)
+            v.miShowSNPs.PerformClick()
+            v.btnRedraw.PerformClick()
+            Assert.Equal(0, dots())
             Using d As New Dialogs(Sub(i)
                                        DirectCast(i, Input_Form).txtInput.Text = "5"
                                        DirectCast(i, Input_Form).OK_Button.PerformClick()
