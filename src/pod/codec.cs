@@ -179,11 +179,7 @@ namespace pod
                     ffmpeg.sws_scale(sws, frame->data, frame->linesize, 0, frame->height, dst, pitch);
                     sdl.Show((IntPtr)p, w * 4);
                 }
-                Frames++;
             }
         }
-
-        /// <summary>Pictures shown since the start.</summary>
-        public int Frames;
     }
 }

@@ -151,5 +151,21 @@ namespace pod.Tests
                 packets.ForEach(Peer.Check);
             }
         }
+
+        [Fact]
+        public void FrameStructureIsStrippedAcrossReads()
+        {
+            var c = new codec { pack_lenth = 8, head_lenth = 2, end_lenth = 1 };
+            // Three frames: header EB 90, five stream bytes, tail 6F; read in pieces of 3, 7 and 14.
+            var input = Enumerable.Range(0, 3).SelectMany(n => new byte[] { 0xEB, 0x90 }.Concat(Enumerable.Range(n * 5, 5).Select(b => (byte)b)).Concat(new byte[] { 0x6F })).ToArray();
+            var output = new List<byte>();
+            int at = 0;
+            foreach (int n in new[] { 3, 7, 14 })
+            {
+                c.Strip(input.Skip(at).ToArray(), n, output);
+                at += n;
+            }
+            Assert.Equal(Enumerable.Range(0, 15).Select(b => (byte)b), output);
+        }
     }
 }

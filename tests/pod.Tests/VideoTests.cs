@@ -1,5 +1,7 @@
 using System;
 using System.Diagnostics;
+using System.Drawing;
+using System.Linq;
 using System.IO;
 using System.Windows.Forms;
 using Xunit;
@@ -17,20 +19,35 @@ namespace pod.Tests
 
         const string TestSource = "ffmpeg -loglevel error -re -f lavfi -i testsrc=size=320x240:rate=25 -t 8 -c:v libx264 -preset ultrafast -tune zerolatency -g 10";
 
+        /// <summary>The colours on a grid over the video area as the screen shows it.</summary>
+        static string Screen(Control video)
+        {
+            using (var b = new Bitmap(video.Width, video.Height))
+            {
+                using (var g = Graphics.FromImage(b)) g.CopyFromScreen(video.PointToScreen(Point.Empty), Point.Empty, video.Size);
+                return string.Join(",", Enumerable.Range(0, 100).Select(i => b.GetPixel(b.Width * (i % 10) / 10, b.Height * (i / 10) / 10).ToArgb()));
+            }
+        }
+
+        /// <summary>Opens the video, checks pictures come and keep coming after a resize, and closes it.</summary>
         static void Plays(Ui ui, string source)
         {
+            var video = ui.Get<PictureBox>("videoSourcePlayer");
+            // The whole area on the screen, so that it can be read back.
+            ui.Form.Location = Point.Empty;
+            ui.Form.Size = new Size(1000, 600);
+            Application.DoEvents();
             ui.Click("bt_open_video");
             Assert.Equal("关闭视频", ui.Get<Button>("bt_open_video").Text);
-            var codec = ui.Get<codec>("codec1");
-                        using (var p = Shell(source))
+            using (var p = Shell(source))
             {
-                Assert.True(Ui.Pump(() => codec.Frames > 5, 8000), "no pictures decoded");
+                Assert.True(Ui.Pump(() => Screen(video).Split(',').Distinct().Count() > 5, 8000), "no picture shown");
                 ui.Form.Width -= 100;
-                int shown = codec.Frames;
-                Assert.True(Ui.Pump(() => codec.Frames > shown + 5, 4000), "no pictures after a resize");
+                string shown = Screen(video);
+                Assert.True(Ui.Pump(() => Screen(video) != shown, 4000), "no new picture after a resize");
                 ui.Click("bt_open_video");
                 Assert.Equal("打开视频", ui.Get<Button>("bt_open_video").Text);
-                Assert.False(codec.IsRun);
+                Assert.False(ui.Get<codec>("codec1").IsRun);
                 p.Kill();
             }
         }
