@@ -32,12 +32,13 @@ namespace pod
         public int Width { get; private set; }
         public int Height { get; private set; }
 
+        // Software drawing: the control's window may not suit OpenGL.
+        static SDLHelper() { SDL_SetHint("SDL_FRAMEBUFFER_ACCELERATION", "0"); }
+
         public int SDL_Init(int width, int height, IntPtr handle)
         {
             lock (Lock)
             {
-                // Software drawing: the control's window may not suit OpenGL.
-                SDL_SetHint("SDL_FRAMEBUFFER_ACCELERATION", "0");
                 if (window == IntPtr.Zero && Init(SDL_INIT_VIDEO) < 0) return -1;
                 if (texture != IntPtr.Zero) SDL_DestroyTexture(texture);
                 if (renderer != IntPtr.Zero) SDL_DestroyRenderer(renderer);

@@ -15,10 +15,10 @@ namespace pod
     {
         public int en_remove, end_lenth, pack_lenth = 128, head_lenth;
         int framePos;
-        Thread thread;
-        volatile bool stop, paused;
+        volatile Thread thread;
+        volatile bool paused;
         SDLHelper sdl;
-        SwsContext* sws;
+        SwsContext* sws;   // kept from run to run; sws_getCachedContext remakes it when sizes change
         byte[] picture = new byte[0];
 
         static codec()
@@ -44,7 +44,7 @@ namespace pod
         {
             Stop();
             sdl = sdlVideo;
-            stop = paused = false;
+            paused = false;
             framePos = 0;
             thread = new Thread(() => Run(url, format, options)) { IsBackground = true };
             thread.Start();
@@ -52,9 +52,10 @@ namespace pod
 
         public void Stop()
         {
-            stop = true;
-            if (thread != null) thread.Join(3000);
+            // A decoding thread that finds itself no longer the current one ends.
+            Thread t = thread;
             thread = null;
+            if (t != null) t.Join(3000);
         }
 
         public void Pause() { paused = true; }
@@ -81,8 +82,6 @@ namespace pod
                 ffmpeg.avcodec_free_context(&ctx);
                 ffmpeg.av_frame_free(&frame);
                 ffmpeg.av_packet_free(&pkt);
-                ffmpeg.sws_freeContext(sws);
-                sws = null;
             }
         }
 
@@ -94,7 +93,7 @@ namespace pod
             AVCodec* decoder = null;
             int index = ffmpeg.av_find_best_stream(fc, AVMediaType.AVMEDIA_TYPE_VIDEO, -1, -1, &decoder, 0);
             if (index >= 0 && (ctx = Open(decoder)) != null)
-                while (!stop && ffmpeg.av_read_frame(fc, pkt) >= 0)
+                while (thread == Thread.CurrentThread && ffmpeg.av_read_frame(fc, pkt) >= 0)
                 {
                     if (pkt->stream_index == index) Decode(ctx, pkt, frame);
                     ffmpeg.av_packet_unref(pkt);
@@ -112,7 +111,7 @@ namespace pod
             var input = new byte[4096];
             var h264 = new List<byte>();
             int n;
-            while (!stop && ctx != null)
+            while (thread == Thread.CurrentThread && ctx != null)
             {
                 fixed (byte* p = input) n = ffmpeg.avio_read(io, p, input.Length);
                 if (n <= 0) break;
