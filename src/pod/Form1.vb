@@ -1210,7 +1210,7 @@ Public Class Form1
             For i = SlideSize To Chromo.GetUpperBound(0)
                 ' Adding the newest entry and removing the one that left keeps each step
                 ' constant-time instead of summing the whole window again.
-                Sum = Sum + (OUTArray(i).byRemark - OUTArray(i - SlideSize).byRemark)
+                Sum = Sum + (CInt(OUTArray(i).byRemark) - OUTArray(i - SlideSize).byRemark)
                 OUTArray(i - Start).Y = Sum
                 If Sum > Max Then Max = Sum
             Next

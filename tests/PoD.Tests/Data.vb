@@ -18,8 +18,9 @@ Friend Module Data
         Return file
     End Function
 
+    ''' <summary>A period of 3 against the unaffected pool's 4, so remarks fall as well as rise across the window's edge.</summary>
     Function Affected() As String
-        Return Pool("affected.xls", Function(c, i) {"AA", "BB", "AB", "AA"}(i Mod 4))
+        Return Pool("affected.xls", Function(c, i) {"AA", "BB", "AB"}(i Mod 3))
     End Function
 
     Function Unaffected() As String
