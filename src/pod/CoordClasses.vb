@@ -231,8 +231,8 @@ Public Class TwoDSort : Implements IComparer
             End If
         End If
 
-        ' Equal positions fall back to the names. The SNP whose name sorts first, or has an equal
-        ' name, is reported as greater, so 0 is never returned here.
+        ' Equal positions fall back to the names. The SNP whose name sorts first is reported as
+        ' greater; the same name on the same position is equal.
         If v1.cm = v2.cm Then
             Dim w(1) As String
             w(0) = v1.SNPRS
@@ -240,7 +240,9 @@ Public Class TwoDSort : Implements IComparer
             Dim c As String()
             c = w
             System.Array.Sort(c)
-            If c(0) = v1.SNPRS Then
+            If v1.SNPRS = v2.SNPRS Then
+                Return 0
+            ElseIf c(0) = v1.SNPRS Then
                 Return 1
             Else
                 Return -1

@@ -35,8 +35,8 @@ Public Class FileDetails
 #Region "Functions"
 
     ''' <summary>
-    ''' Set when required columns are missing, or in the three-argument constructor when Scale is
-    ''' not one of the four upper-cased names.
+    ''' Set when required columns are missing or the file cannot be read, or in the three-argument
+    ''' constructor when Scale is not one of the four upper-cased names.
     ''' </summary>
     Public ReadOnly Property FileError() As Boolean
         Get
@@ -302,9 +302,11 @@ Public Class FileDetails
             ' Unlike the generic Catch, this path does not return. It falls through to the
             ' enabling below with every flag still False.
             MsgBox("Windows would not let the programme open the file" & ControlChars.NewLine & "Try running the programme from the desk top.", MsgBoxStyle.Information, "Error.")
+            gError = True
         Catch ex As Exception
             ' Errormessage is never changed from "", so any other failure shows the message and
             ' returns with the buttons disabled.
+            gError = True
             If Errormessage = "" Then
                 MsgBox("Could not get data from file!" & ControlChars.NewLine & ex.Message, MsgBoxStyle.Information, "Error.")
                 Exit Sub

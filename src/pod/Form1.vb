@@ -135,7 +135,7 @@ Public Class Form1
                 Me.Enabled = True
                 Exit Sub
             End If
-            Unaffected(sUnaffected)
+            If Not Unaffected(sUnaffected) Then Exit Sub
 
             For i = 1 To 22
                 SNPs = GetData(i)
@@ -150,6 +150,7 @@ Public Class Form1
             btnView.Enabled = True
 
         Catch ex As Exception
+            MsgBox("The analysis could not be completed." & vbCrLf & ex.Message, MsgBoxStyle.Information, "Error.")
         Finally
             Me.Enabled = True
         End Try
@@ -157,7 +158,7 @@ Public Class Form1
     End Sub
 
     Private Function Affected(ByVal DadsFile As String) As Boolean
-        Dim sr As IO.StreamReader
+        Dim sr As IO.StreamReader = Nothing
         Dim fd As FileDetails
         Dim RSName, Chromosome, Distance, Genotype As Integer
         Dim SNP As SNP
@@ -296,7 +297,10 @@ Public Class Form1
             "Try running the programme from the desk top.", MsgBoxStyle.Information, "Error.")
             Return False
         Catch ex As Exception
+            MsgBox("Could not get data from file!" & vbCrLf & ex.Message, MsgBoxStyle.Information, "Error.")
             Return False
+        Finally
+            If sr IsNot Nothing Then sr.Close()
         End Try
         Return True
     End Function
@@ -424,8 +428,8 @@ Public Class Form1
     End Function
 
 
-    Private Sub Unaffected(ByVal MumsFile As String)
-        Dim sr As IO.StreamReader
+    Private Function Unaffected(ByVal MumsFile As String) As Boolean
+        Dim sr As IO.StreamReader = Nothing
         Dim fd As FileDetails
         Dim RSName, Chromosome, Distance, Genotype As Integer
         Dim RS, v() As String
@@ -435,8 +439,8 @@ Public Class Form1
             Me.Enabled = False
             fd = New FileDetails(ScaleType, MumsFile, True)
 
-            If fd.DialogResult = Windows.Forms.DialogResult.Cancel Then
-                Exit Sub
+            If fd.DialogResult = Windows.Forms.DialogResult.Cancel OrElse fd.FileError Then
+                Return False
             End If
 
             ReDim v(0)
@@ -479,7 +483,7 @@ Public Class Form1
                         DataFile & vbCrLf & _
                         "The program will stop reading the files and try to continue", MsgBoxStyle.Information, "Memory error")
                         ' The rest of the unaffected file is not read after this.
-                        Exit Sub
+                        Return True
                     Catch ex As Exception
                     End Try
                 Else
@@ -490,14 +494,19 @@ Public Class Form1
 
         Catch ex As OutOfMemoryException
             MsgBox("The program has run out of the memory available to it calculating the IBD overlap.", MsgBoxStyle.Information, "Memory error")
+            Return False
         Catch ex As Security.SecurityException
             MsgBox("Windows will not let the programme read a file" & vbCrLf & _
             "Try running the programme from the desk top.", MsgBoxStyle.Information, "Error.")
+            Return False
         Catch ex As Exception
-
-
+            MsgBox("Could not get data from file!" & vbCrLf & ex.Message, MsgBoxStyle.Information, "Error.")
+            Return False
+        Finally
+            If sr IsNot Nothing Then sr.Close()
         End Try
-    End Sub
+        Return True
+    End Function
 
 
     Private Sub ReDimArray()
@@ -1129,7 +1138,7 @@ Public Class Form1
                     Next
                 End If
             Catch ex As Exception
-
+                MsgBox("Could not write the file " & File & vbCrLf & ex.Message, MsgBoxStyle.Information, "Error.")
             Finally
                 Try
                     ' sw is still Nothing if opening the file failed, which is why the Close has
@@ -1197,6 +1206,7 @@ Public Class Form1
             Dim f As New Font("Times New Roman", 10)
             g.DrawString("Slide larger than the number of SNPs on this chromosome (" & _
             Chromo.GetUpperBound(0).ToString & " SNPs)", f, Brushes.Black, 10, 45)
+            f.Dispose()
 
         Else
             ' Work out the push forward
@@ -1284,6 +1294,7 @@ Public Class Form1
             ' The y axis is flipped so larger window sums are drawn higher on the bitmap.
             g.DrawLine(Pens.Black, CSng(OUTArray(i - 1).X * cm), height - CSng(OUTArray(i - 1).Y * max2), CSng(OUTArray(i).X * cm), height - CSng(OUTArray(i).Y * max2))
         Next
+        g.Dispose()
 
         Return bm
 

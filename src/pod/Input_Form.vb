@@ -124,14 +124,14 @@ Public Class Input_Form
                             & "(" & CStr(CInt(dmin)) & " - " & CStr(CInt(dmax)) & ")", _
                             MsgBoxStyle.Information, "Input Error")
                 End Try
-            Case Value_Type.tSingle
+            Case Value_Type.tSingle, Value_Type.tDouble
                 Try
-                    Dim s As Single
-                    s = CSng(txtInput.Text.Trim)
+                    Dim s As Double
+                    s = If(VT = Value_Type.tSingle, CSng(txtInput.Text.Trim), CDbl(txtInput.Text.Trim))
                     If s < dmin Or s > dmax Then Throw New System.Exception("Range")
-                    ' The stored text is the Single's own formatting, which may differ from what
-                    ' was typed.
-                    sValue = s.ToString
+                    ' The stored text is the number's own formatting, a Single's for tSingle, which
+                    ' may differ from what was typed.
+                    sValue = If(VT = Value_Type.tSingle, CSng(s).ToString, s.ToString)
                     Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     Me.Close()
                 Catch ex As Exception
@@ -143,10 +143,10 @@ Public Class Input_Form
                 Try
                     Dim l As Integer
                     l = txtInput.Text.Trim.Length
-                    ' sValue takes the trimmed text before the check, so it changes even when the
-                    ' length is refused.
+                    ' sValue takes the trimmed text only once its length passes, so a refused
+                    ' entry leaves the initial Value.
+                    If l < 1 Or l < dmin Or l > dmax Then Throw New System.Exception("Range")
                     sValue = txtInput.Text.Trim
-                    If l < 1 Or l > dmax Then Throw New System.Exception("Range")
                     Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     Me.Close()
                 Catch ex As Exception
@@ -154,9 +154,10 @@ Public Class Input_Form
                             & "(" & CStr(CInt(dmin)) & " - " & CStr(CInt(dmax)) & ")", _
                             MsgBoxStyle.Information, "Input Error")
                 End Try
-            ' Accepted with no check of the text, and sValue is not updated.
+            ' Accepted with no check of the text.
             Case Value_Type.email
                 Try
+                    sValue = txtInput.Text.Trim
                     Me.DialogResult = System.Windows.Forms.DialogResult.OK
                     Me.Close()
 

@@ -35,6 +35,9 @@ Public Class ORFs
         Me.Text = "Chromosome: " & (cboChromo.SelectedIndex + 1).ToString
     End Sub
     Public Sub TheImage(ByVal btm As Bitmap)
+        ' The plot it replaces, and a marked copy of it on show, are let go.
+        If pORF.Image IsNot gbtm Then pORF.Image.Dispose()
+        If gbtm IsNot Nothing Then gbtm.Dispose()
         pORF.Image = btm
         ' Keeps the unmarked plot so each mouse step draws its marker lines on a fresh copy and
         ' old lines do not pile up.
@@ -47,6 +50,8 @@ Public Class ORFs
         bSelect = True
         ex(0) = e.X
         gr.DrawLine(Pens.Black, ex(0), 0, ex(0), bMem.Height)
+        gr.Dispose()
+        If pORF.Image IsNot gbtm Then pORF.Image.Dispose()
         pORF.Image = bMem
     End Sub
 
@@ -56,6 +61,8 @@ Public Class ORFs
         Dim gr As Graphics = Graphics.FromImage(bMem)
         gr.DrawLine(Pens.Black, ex(0), 0, ex(0), bMem.Height)
         gr.DrawLine(Pens.Black, e.X, 0, e.X, bMem.Height)
+        gr.Dispose()
+        If pORF.Image IsNot gbtm Then pORF.Image.Dispose()
         pORF.Image = bMem
     End Sub
 
@@ -66,6 +73,8 @@ Public Class ORFs
         Dim gr As Graphics = Graphics.FromImage(bMem)
         gr.DrawLine(Pens.Black, ex(0), 0, ex(0), bMem.Height)
         gr.DrawLine(Pens.Black, e.X, 0, e.X, bMem.Height)
+        gr.Dispose()
+        If pORF.Image IsNot gbtm Then pORF.Image.Dispose()
         pORF.Image = bMem
         ' ex(0) may end up larger than ex(1) when the drag goes leftward.
         ex(1) = e.X

@@ -105,7 +105,10 @@ Public Class JobsTests
             Dim w = v.pORF.Width
             Dim out = Path.Combine(Data.Dir, "region.xls")
             Dialogs.Mouse(v.pORF, "OnMouseDown", w * 2 \ 10)
+            Dim marked = v.pORF.Image
             Dialogs.Mouse(v.pORF, "OnMouseMove", w \ 10)
+            ' Each step of the drag lets go of the picture it replaces.
+            Assert.Throws(Of ArgumentException)(Function() marked.Width)
             Dialogs.Mouse(v.pORF, "OnMouseUp", w \ 10)
             Using d As New Dialogs(Dialogs.Pick(out))
                 v.btnView.PerformClick()

@@ -38,6 +38,20 @@ Public Class RulesTests
         End Using
     End Sub
 
+    <Fact>
+    Sub AnUnaffectedFileThatCannotBeReadIsReportedOnceAndLeavesViewOff()
+        Dim shortFile = Path.Combine(Data.Dir, "short.xls")
+        File.WriteAllText(shortFile, "dbSNP RS ID" & vbTab & "Chromosome" & vbTab & "Physical Position" & vbTab & "Sample CALL" & vbCrLf)
+        Using f As New Form1, d As New Dialogs(Dialogs.Pick(Data.Affected()), Dialogs.Pick(shortFile), Dialogs.Physical(New List(Of String)), Dialogs.Close, Dialogs.Close)
+            f.Show()
+            f.btnAffected.PerformClick()
+            f.btnUnaffected.PerformClick()
+            f.btnAnalyse.PerformClick()
+            Assert.Equal({"Error."}, d.Titles.Skip(3).ToArray)
+            Assert.False(f.btnView.Enabled)
+        End Using
+    End Sub
+
     ''' <summary>Exports chromosome 1 whole, dragging across the plot, to the given file.</summary>
     Private Shared Function Export(ByVal affectedFile As String, ByVal out As String) As String()
         Using f As New Form1
@@ -91,5 +105,27 @@ Public Class RulesTests
             Assert.Equal("Input Error", d.Titles(1))
             Assert.Equal(600, i.ToInteger)
         End Using
+    End Sub
+
+    ''' <summary>Types into the prompt and presses OK; what stays open after that is closed.</summary>
+    Private Shared Function Entered(ByVal i As Input_Form, ByVal text As String) As Input_Form
+        Using d As New Dialogs(Sub(f)
+                                   i.txtInput.Text = text
+                                   i.OK_Button.PerformClick()
+                               End Sub, Dialogs.Close, Dialogs.Close)
+            i.ShowDialog()
+        End Using
+        Return i
+    End Function
+
+    <Fact>
+    Sub EachTypeOfEntryIsKeptOnlyWhenAccepted()
+        Dim d = Entered(New Input_Form("Size", "1", "Size", 10, 0, Input_Form.Value_Type.tDouble), "2.25")
+        Assert.Equal(DialogResult.OK, d.DialogResult)
+        Assert.Equal(2.25, d.ToDouble)
+        Dim t = Entered(New Input_Form("Name", "abc", 5, 3, "Name"), "ab")
+        Assert.Equal(DialogResult.Cancel, t.DialogResult)
+        Assert.Equal("abc", t.TextToString)
+        Assert.Equal("a@b.org", Entered(New Input_Form("Mail", "", "Mail", 0, 0, Input_Form.Value_Type.email), "a@b.org").TextToString)
     End Sub
 End Class
