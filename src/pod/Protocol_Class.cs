@@ -24,7 +24,7 @@ namespace pod
      *   0x36 Pack_X()    32 bytes  5 x.cmd (3: get ready for an upgrade)  6-30 0
      *   0x14 upgrade     5 packet number low byte  6 0x00 more to come / 0x10 last | number >> 8
      *                    7.. up to 50 bytes of the image
-     * From the pod:
+     * From the pod (over its network port, TCP 2000, these begin BB 6D DC):
      *   0x40 status      47 bytes  5 t1: aim_longi, 13 aim_lati (float64), 21 aim_height (float32), 25-26 0
      *                              27 f1.track_state (0 stop, 1 search, 2 track, 3 lost)
      *                              28 b1: yaw, 30 pitch (int16 angle), 32-33 0

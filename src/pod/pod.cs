@@ -408,6 +408,7 @@ namespace pod
                 udpcSend.Close();
                 Thread.Sleep(100);
             }
+            if (serial_state == Control_Method.tcp_hi) hi_tcpClient.Close();
 
 
             pTimer.Enabled = false;
@@ -496,7 +497,7 @@ namespace pod
                 speed_yaw = speed_yaw * speed_yaw* speed_yaw * tb_joy_sopeed_sen.Value;
                 speed_pitch = speed_pitch * speed_pitch * speed_pitch * tb_joy_sopeed_sen.Value;
                
-                if (protocol.c1.video == 0 || protocol.c1.video == 2)
+                if ((protocol.c1.video == 0 || protocol.c1.video == 2) && protocol.d1.zoompos != 0)
                 {
                     speed_yaw /= protocol.d1.zoompos;
                     speed_pitch /= protocol.d1.zoompos;
@@ -618,7 +619,7 @@ namespace pod
                 protocol.m.uav_pitch = (float)num_plane_pitch.Value;
                 protocol.m.uav_roll = (float)num_plane_roll.Value;
                 protocol.Pack3();
-                serialPort1.Write(protocol.pack_buf[2],0,48);
+                if (serialPort1.IsOpen) serialPort1.Write(protocol.pack_buf[2],0,48);
                 time_cnt = 0;
                 
             }
@@ -737,7 +738,7 @@ namespace pod
             time_cnt = 0;
         }
 
-        private void Pro_rx_data()
+        private void Pro_rx_data(List<byte> buffer, Rx_Class rx_class)
         {
             while (buffer.Count != 0)
             {
@@ -863,7 +864,7 @@ namespace pod
                 {
                     buffer.Add(b);
                 }
-                Pro_rx_data();
+                Pro_rx_data(buffer, rx_class);
             }
             finally
             {
@@ -882,7 +883,7 @@ namespace pod
                     if (recv.Length != 0)
                     {
                         buffer.AddRange(recv);
-                        Pro_rx_data();
+                        Pro_rx_data(buffer, rx_class);
                     }
                 }
                 catch (Exception)
@@ -916,6 +917,7 @@ namespace pod
                         }
                         catch (Exception er)
                         {
+                            if (udpcRecv != null) udpcRecv.Close();
                             MessageBox.Show("连接出错 " + er.Message);
                         }
                     }
@@ -924,10 +926,10 @@ namespace pod
                         //串口设置
                         if (!serialPort1.IsOpen)
                         {
-                            serialPort1.BaudRate = Convert.ToInt32(cb_bps.Text);
-                            serialPort1.PortName = cb_com.Text;
                             try
                             {
+                                serialPort1.BaudRate = Convert.ToInt32(cb_bps.Text);
+                                serialPort1.PortName = cb_com.Text;
                                 serialPort1.Open();
                             }
                             catch (Exception)
@@ -945,14 +947,21 @@ namespace pod
                     }
                     else
                     {
-                        hi_tcpClient = new TcpClient(tb_hi_ip.Text, 2000);
-                        thr_hi_tcp_recv = new Thread(Hi_TCP_RecvThread);
-                        thr_hi_tcp_recv.Start();
-                        if (hi_tcpClient.Connected)
+                        try
                         {
-                            serial_state = Control_Method.tcp_hi;
-                            pTimer.Enabled = true;
-                            bt_serial.Text = "断开连接";
+                            hi_tcpClient = new TcpClient(tb_hi_ip.Text, 2000);
+                            thr_hi_tcp_recv = new Thread(Hi_TCP_RecvThread);
+                            thr_hi_tcp_recv.Start();
+                            if (hi_tcpClient.Connected)
+                            {
+                                serial_state = Control_Method.tcp_hi;
+                                pTimer.Enabled = true;
+                                bt_serial.Text = "断开连接";
+                            }
+                        }
+                        catch (Exception er)
+                        {
+                            MessageBox.Show("连接出错 " + er.Message);
                         }
                     }
 
@@ -1009,9 +1018,10 @@ namespace pod
                     len = stream.Read(RecvBytes, 0, 100);
                     if (len > 0)
                     {
-                        buffer.AddRange(new ArraySegment<byte>(RecvBytes, 0, len));
-                        Pro_rx_data();
+                        hi_tcp_buffer.AddRange(new ArraySegment<byte>(RecvBytes, 0, len));
+                        Pro_rx_data(hi_tcp_buffer, hi_tcp_rx_class);
                     }
+                    else return;    //吊舱已关闭连接
 
                 }
                 catch (Exception) { return; }
@@ -1084,7 +1094,7 @@ namespace pod
                     break;
 
             }
-            builder.Clear();
+            var builder = new StringBuilder();
             for (int i = 0; i < len; i++)
                 builder.Append(dat[i].ToString("X2") + " ");
             this.Invoke((EventHandler)(delegate
@@ -1815,13 +1825,14 @@ namespace pod
                     while (true)
                     {
                         /////////////////////////////////////////////////////错误重发
-                        if (restate == 3 || restate == 2)
+                        //取出应答并复位，发送时收到的应答不会丢
+                        int state = Interlocked.Exchange(ref restate, 10);
+                        if (state == 3 || state == 2)
                         {
-                            restate = 10;
                             upgrade_start = false;
                             break;
                         }
-                        if (restate == 4)
+                        if (state == 4)
                         {
                             //下位机验证正确
                             //从第一包开始发送
@@ -1830,14 +1841,14 @@ namespace pod
                             pack_upgrade();
                             upgrade_timer = 0;
                         }
-                        else if (restate == 0)
+                        else if (state == 0)
                         {
                             //包数据验证正确
                             uppack_cnt++;
                             pack_upgrade();
                             upgrade_timer = 0;
                         }
-                        else if (restate == 1)
+                        else if (state == 1)
                         {
                             //下位机验证错误，状态复位
                             pack_upgrade();
@@ -1849,7 +1860,6 @@ namespace pod
                             pack_upgrade();
                             upgrade_timer = 0;
                         }
-                        restate = 10;
                         Thread.Sleep(1);
                     }
                 }
@@ -1890,7 +1900,7 @@ namespace pod
             {
                 upgrade_pack[datalenth + 7] ^= upgrade_pack[i];
             }
-            serialPort1.Write(upgrade_pack, 0, datalenth + 8);
+            send_disp(upgrade_pack, datalenth + 8);
         }
 
 

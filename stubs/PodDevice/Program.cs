@@ -2,10 +2,10 @@
 // is written at the top of src/pod/Protocol_Class.cs) on this machine only:
 //   mono PodDevice.exe [group] [control port] [telemetry port] [upgrade file]
 //     (defaults 239.0.0.10 9001 9002 upgrade.bin) joins the group on the control port, listens on
-//     TCP 127.0.0.1:2000 (frames wrapped EB 90 len ... sum), prints each frame it receives decoded,
-//     moves its own state by the commands and sends 0x40 status frames five times a second to the
-//     group's telemetry port and to the TCP client. It answers the upgrade (0x14) frames and writes
-//     the received image to the upgrade file.
+//     TCP 127.0.0.1:2000 (frames wrapped EB 90 len ... sum; there its own frames begin BB 6D DC),
+//     prints each frame it receives decoded, moves its own state by the commands and sends 0x40
+//     status frames five times a second to the group's telemetry port and to the TCP client. It
+//     answers the upgrade (0x14) frames and writes the received image to the upgrade file.
 //   mono PodDevice.exe video PORT PACK HEAD TAIL < stream.h264
 //     sends the H.264 on its input to udp://127.0.0.1:PORT as the pod's frame structure: frames of
 //     PACK bytes, HEAD header bytes (EB 90, then a counter), the stream, TAIL tail bytes.
@@ -210,8 +210,9 @@ class PodDevice
         var w = new byte[f.Length + 4];
         w[0] = 0xEB; w[1] = 0x90; w[2] = (byte)f.Length;
         f.CopyTo(w, 3);
+        w[3] = 0xBB; w[4] = 0x6D;
         int sum = 0;
-        foreach (byte b in f) sum += b;
+        for (int i = 3; i < w.Length - 1; i++) sum += w[i];
         w[w.Length - 1] = (byte)sum;
         try { tcp.Write(w, 0, w.Length); } catch (IOException) { tcp = null; }
     }

@@ -234,6 +234,17 @@ namespace pod.Tests
                 Assert.True(Ui.Pump(() => ui.Get<Label>("lb_zoompos").Text == "12.5"));
                 Assert.Equal(new[] { "90", "-45", "红外", "跟踪", "116.1234567", "39.7654321", "123.5" },
                     new[] { "lb_yaw_angle", "lb_pitch_angle", "lb_video", "lb_track_state", "lb_longi", "lb_lati", "lb_height" }.Select(l => ui.Get<Label>(l).Text));
+                // Over the pod's network port its frames begin BB 6D DC.
+                ui.Click("bt_serial");
+                peer.ListenTcp();
+                ui.Show<TabControl>("tc_control").SelectedIndex = 2;
+                ui.Get<TextBox>("tb_hi_ip").Text = "127.0.0.1";
+                ui.Click("bt_serial");
+                Assert.True(Ui.Pump(() => peer.Tcp != null));
+                var f = Status(116, 39, 50, 0, 0, 0, 0, 3);
+                f[0] = 0xBB; f[1] = 0x6D;
+                peer.Tcp.GetStream().Write(f, 0, f.Length);
+                Assert.True(Ui.Pump(() => ui.Get<Label>("lb_zoompos").Text == "3"));
             }
         }
 

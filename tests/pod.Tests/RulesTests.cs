@@ -1,7 +1,10 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Net;
+using System.Net.Sockets;
 using System.Reflection;
+using System.Threading;
 using System.Windows.Forms;
 using Xunit;
 
@@ -59,7 +62,7 @@ namespace pod.Tests
         static void Receive(Ui ui, params byte[] bytes)
         {
             ui.Get<List<byte>>("buffer").AddRange(bytes);
-            typeof(pod).GetMethod("Pro_rx_data", Any).Invoke(ui.Form, null);
+            typeof(pod).GetMethod("Pro_rx_data", Any).Invoke(ui.Form, new[] { ui.Get<object>("buffer"), ui.Get<object>("rx_class") });
         }
 
         [Fact]
@@ -104,6 +107,41 @@ namespace pod.Tests
         }
 
         [Fact]
+        public void ConnectFailuresAreShownAndTheTcpReceiverEndsWithThePodOrTheWindow()
+        {
+            using (var d = new Dialogs())
+            {
+                var ui = new Ui();
+                ui.Show<TabControl>("tc_control").SelectedIndex = 0;
+                ui.Get<ComboBox>("cb_com").Text = "";
+                ui.Click("bt_serial");
+                ui.Show<TabControl>("tc_control").SelectedIndex = 2;
+                ui.Get<TextBox>("tb_hi_ip").Text = "127.0.0.1";
+                ui.Click("bt_serial");
+                Assert.Equal("请检查串口连接", d.Messages[0]);
+                Assert.StartsWith("连接出错 ", d.Messages[1]);
+                Assert.Equal("连接", ui.Get<Button>("bt_serial").Text);
+                var listener = new TcpListener(IPAddress.Loopback, 2000);
+                listener.Start();
+                try
+                {
+                    ui.Click("bt_serial");
+                    listener.AcceptTcpClient().Close();
+                    Assert.True(ui.Get<Thread>("thr_hi_tcp_recv").Join(3000), "the receiver spins on after the pod closed");
+                    ui.Click("bt_serial");
+                    ui.Click("bt_serial");
+                    using (var quiet = listener.AcceptTcpClient())
+                    {
+                        ui.Form.Close();
+                        Assert.True(ui.Get<Thread>("thr_hi_tcp_recv").Join(3000), "the receiver outlives the window");
+                        Assert.Equal(0, quiet.GetStream().Read(new byte[1], 0, 1));
+                    }
+                }
+                finally { listener.Stop(); }
+            }
+        }
+
+        [Fact]
         public void SendCheckSendsEachPartAndKeepsOnlyMotionAfterwards()
         {
             using (var peer = new Peer())
@@ -140,8 +178,8 @@ namespace pod.Tests
                 for (int n = 0; n < 3; n++)
                 {
                     ui.Form.uppack_cnt = n;
-                    // The packet is made, then written to the serial port, which is closed here.
-                    Assert.Throws<TargetInvocationException>(() => typeof(pod).GetMethod("pack_upgrade", Any).Invoke(ui.Form, null));
+                    // The packet is made, then sent on the connection, which is none here.
+                    typeof(pod).GetMethod("pack_upgrade", Any).Invoke(ui.Form, null);
                     packets.Add(ui.Form.upgrade_pack.Take(ui.Form.upgrade_pack[3] + 3).ToArray());
                 }
                 Assert.Equal(new[] { 58, 58, 28 }, packets.Select(f => f.Length));
