@@ -2,7 +2,7 @@ Imports PoD
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>One test a job, V1 to V6, through Form1 as a user drives it.</summary>
+''' <summary>One test a job through Form1 as a user drives it.</summary>
 Public Class JobsTests
 
     ''' <summary>Chooses both files and runs Analyse, returning the scales FileDetails offered.</summary>
@@ -23,7 +23,7 @@ Public Class JobsTests
     End Function
 
     <Fact>
-    Sub V1_StartOpensForm1()
+    Sub StartOpensForm1()
         Dim app As New My.MyApplication
         Dim shown As Form = Nothing
         Using t As New Timer With {.Interval = 100}
@@ -38,7 +38,7 @@ Public Class JobsTests
     End Sub
 
     <Fact>
-    Sub V2_ChooseFilesRefusesDuplicateAndEnablesAnalyse()
+    Sub ChooseFilesRefusesDuplicateAndEnablesAnalyse()
         Using f As New Form1, d As New Dialogs(Dialogs.Pick(Data.Affected()), Dialogs.Pick(Path.Combine(Data.Dir, "affected.xls")), Dialogs.Close, Dialogs.Pick(Data.Unaffected()))
             f.Show()
             f.btnAffected.PerformClick()
@@ -54,7 +54,7 @@ Public Class JobsTests
     End Sub
 
     <Fact>
-    Sub V3_AnalyseOffersFoundScalesAndEnablesView()
+    Sub AnalyseOffersFoundScalesAndEnablesView()
         Using f As New Form1
             f.Show()
             Dim offered = Analysed(f)
@@ -64,7 +64,7 @@ Public Class JobsTests
     End Sub
 
     <Fact>
-    Sub V4_ViewPlotsChromosomeAndTakesSlideSize()
+    Sub ViewPlotsChromosomeAndTakesSlideSize()
         Using f As New Form1
             f.Show()
             Analysed(f)
@@ -97,7 +97,7 @@ Public Class JobsTests
     End Sub
 
     <Fact>
-    Sub V5_DragThenViewDataWritesTheRegion()
+    Sub DragThenViewDataWritesTheRegion()
         Using f As New Form1
             f.Show()
             Analysed(f)
@@ -123,7 +123,7 @@ Public Class JobsTests
     End Sub
 
     <Fact>
-    Sub V6_ClosingViewEnablesViewAndNewFileClosesIt()
+    Sub ClosingViewEnablesViewAndNewFileClosesIt()
         Using f As New Form1
             f.Show()
             Analysed(f)

@@ -15,7 +15,7 @@ namespace pod.Tests
         static int[] V(params int[] v) { return v; }
 
         [Fact]
-        public void C1_StartListsPortsDevicesAddressesAndHidesParameters()
+        public void StartListsPortsDevicesAddressesAndHidesParameters()
         {
             new Properties.Settings { cpuid = "" }.Save();
             pod shown = null;
@@ -39,7 +39,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C2_ConnectsAndDisconnectsOverUdpAndTcp()
+        public void ConnectsAndDisconnectsOverUdpAndTcp()
         {
             using (var peer = new Peer())
             using (var ui = new Ui())
@@ -64,7 +64,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C3_GimbalMovesByButtonsKeysAngleAndMouse()
+        public void GimbalMovesByButtonsKeysAngleAndMouse()
         {
             using (var peer = new Peer())
             using (var ui = new Ui())
@@ -113,7 +113,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C4_CalibratesGyroSetsZeroAndSaves()
+        public void CalibratesGyroSetsZeroAndSaves()
         {
             using (var peer = new Peer())
             using (var ui = new Ui())
@@ -129,7 +129,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C5_TracksByButtonsKeyDoubleClickAndCancelsByRightClick()
+        public void TracksByButtonsKeyDoubleClickAndCancelsByRightClick()
         {
             using (var peer = new Peer())
             using (var ui = new Ui())
@@ -161,7 +161,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C6_CameraZoomsWhileHeldAndTakesItsSettings()
+        public void CameraZoomsWhileHeldAndTakesItsSettings()
         {
             using (var peer = new Peer())
             using (var ui = new Ui())
@@ -224,7 +224,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C7_StatusFramesFillTheLabels()
+        public void StatusFramesFillTheLabels()
         {
             using (var peer = new Peer())
             using (var ui = new Ui())
@@ -249,7 +249,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C9_PeriodicCommandGoesOutEverySecond()
+        public void PeriodicCommandGoesOutEverySecond()
         {
             using (var peer = new Peer())
             using (var ui = new Ui())
@@ -263,7 +263,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C10_PasswordShowsTheParameterTabOnThisMachineOnly()
+        public void PasswordShowsTheParameterTabOnThisMachineOnly()
         {
             var ui = new Ui();
             var tabs = ui.Get<TabControl>("tabControl1");
@@ -280,7 +280,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C11_PidFlashAndPassThroughFrames()
+        public void PidFlashAndPassThroughFrames()
         {
             using (var peer = new Peer())
             using (var ui = new Ui())
@@ -311,7 +311,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C12_UpgradeAsksThePodThenPacksTheFirstPacketWhenReady()
+        public void UpgradeAsksThePodThenPacksTheFirstPacketWhenReady()
         {
             var bin = Path.GetTempFileName();
             File.WriteAllBytes(bin, Enumerable.Range(0, 120).Select(i => (byte)i).ToArray());
@@ -339,7 +339,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C16_ResizingScalesControlsAndVideoArea()
+        public void ResizingScalesControlsAndVideoArea()
         {
             using (var ui = new Ui())
             {
@@ -354,7 +354,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C17_ClosingSavesSettingsAndTheNextStartRestoresThem()
+        public void ClosingSavesSettingsAndTheNextStartRestoresThem()
         {
             using (var ui = new Ui())
             {

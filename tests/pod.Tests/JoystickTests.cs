@@ -5,7 +5,7 @@ using Xunit;
 
 namespace pod.Tests
 {
-    /// <summary>C13: a file standing in for /dev/input/js0 drives the gimbal through pod's timer.</summary>
+    /// <summary>A file standing in for /dev/input/js0 drives the gimbal through pod's timer.</summary>
     public class JoystickTests
     {
         static void Event(FileStream js, byte type, byte number, short value)
@@ -29,7 +29,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C13_JoystickMovesTracksZoomsAndSwitchesImage()
+        public void JoystickMovesTracksZoomsAndSwitchesImage()
         {
             string file = Path.GetTempFileName();
             using (var peer = new Peer())

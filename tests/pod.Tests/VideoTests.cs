@@ -53,7 +53,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C14_NetworkVideoPlaysAndStops()
+        public void NetworkVideoPlaysAndStops()
         {
             using (var ui = new Ui())
             {
@@ -64,7 +64,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C14_FrameStructuredVideoIsStrippedAndPlays()
+        public void FrameStructuredVideoIsStrippedAndPlays()
         {
             string device = Path.Combine(Path.GetDirectoryName(typeof(VideoTests).Assembly.Location), "../../../../../stubs/PodDevice/bin/Debug/net48/PodDevice.exe");
             using (var ui = new Ui())
@@ -80,7 +80,7 @@ namespace pod.Tests
         }
 
         [Fact]
-        public void C15_UsbVideoWithoutCaptureDeviceSaysSo()
+        public void UsbVideoWithoutCaptureDeviceSaysSo()
         {
             using (var ui = new Ui())
             using (var d = new Dialogs())
